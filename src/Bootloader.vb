@@ -82,14 +82,14 @@ Public Class Bootloader
 
         ' Default selection is erase, program and verify on, blank check off. Each arrow image
         ' must match its flag, because the click handlers toggle according to the flag.
-        chkBtnErase.Image = image.FromFile(My.Application.Info.DirectoryPath & "\pictures\botones\arrow_Selected.bmp")
+        chkBtnErase.Image = image.FromFile(My.Application.Info.DirectoryPath & "/pictures/botones/arrow_Selected.bmp")
         bErase_Enabled = True
         bBlankCheck_Enabled = False
 
-        chkBtnProgram.Image = image.FromFile(My.Application.Info.DirectoryPath & "\pictures\botones\arrow_Selected.bmp")
+        chkBtnProgram.Image = image.FromFile(My.Application.Info.DirectoryPath & "/pictures/botones/arrow_Selected.bmp")
         bProgram_Enabled = True
 
-        chkBtnVerify.Image = image.FromFile(My.Application.Info.DirectoryPath & "\pictures\botones\arrow_Selected.bmp")
+        chkBtnVerify.Image = image.FromFile(My.Application.Info.DirectoryPath & "/pictures/botones/arrow_Selected.bmp")
         bVerify_Enabled = True
 
         subOpenLastFiles()
@@ -116,12 +116,12 @@ Public Class Bootloader
 
     End Sub
     Private Sub subJM128Connected()
-        picUSB.Image = image.FromFile(My.Application.Info.DirectoryPath & "\pictures\botones\greenicon.jpg")
+        picUSB.Image = image.FromFile(My.Application.Info.DirectoryPath & "/pictures/botones/greenicon.jpg")
 
     End Sub
 
     Private Sub subJM128Disconnected()
-        picUSB.Image = image.FromFile(My.Application.Info.DirectoryPath & "\pictures\botones\redicon.jpg")
+        picUSB.Image = image.FromFile(My.Application.Info.DirectoryPath & "/pictures/botones/redicon.jpg")
 
 
     End Sub
@@ -142,12 +142,12 @@ Public Class Bootloader
         subProcesaArchivo()
 
         If fnProgramar(129) Then
-            picProgramSt.Image = image.FromFile(My.Application.Info.DirectoryPath & "\pictures\botones\ok.jpg")
+            picProgramSt.Image = image.FromFile(My.Application.Info.DirectoryPath & "/pictures/botones/ok.jpg")
 
             subAddStatus(tab & "Done" & strenter)
 
         Else
-            picProgramSt.Image = image.FromFile(My.Application.Info.DirectoryPath & "\pictures\botones\error.jpg")
+            picProgramSt.Image = image.FromFile(My.Application.Info.DirectoryPath & "/pictures/botones/error.jpg")
 
             subAddStatus(tab & "Error" & strenter)
         End If
@@ -306,7 +306,7 @@ Public Class Bootloader
         Dim oExcelFile As IO.StreamWriter
 
         'Open the file for writting
-        oExcelFile = New IO.StreamWriter(My.Application.Info.DirectoryPath & "\Lof10.txt")
+        oExcelFile = New IO.StreamWriter(My.Application.Info.DirectoryPath & "/Lof10.txt")
 
         Try
 
@@ -403,10 +403,10 @@ Public Class Bootloader
     'se limpia los bitmaps mientras no se este ejecutando en la funcion de ejecutuar
     Private Sub subClearSt()
         If Not bInExecute Then
-            picEraseSt.Image = image.FromFile(My.Application.Info.DirectoryPath & "\pictures\botones\gray.bmp")
-            picBlankSt.Image = image.FromFile(My.Application.Info.DirectoryPath & "\pictures\botones\gray.bmp")
-            picProgramSt.Image = image.FromFile(My.Application.Info.DirectoryPath & "\pictures\botones\gray.bmp")
-            picVerifySt.Image = image.FromFile(My.Application.Info.DirectoryPath & "\pictures\botones\gray.bmp")
+            picEraseSt.Image = image.FromFile(My.Application.Info.DirectoryPath & "/pictures/botones/gray.bmp")
+            picBlankSt.Image = image.FromFile(My.Application.Info.DirectoryPath & "/pictures/botones/gray.bmp")
+            picProgramSt.Image = image.FromFile(My.Application.Info.DirectoryPath & "/pictures/botones/gray.bmp")
+            picVerifySt.Image = image.FromFile(My.Application.Info.DirectoryPath & "/pictures/botones/gray.bmp")
 
         End If
 
@@ -422,7 +422,7 @@ Public Class Bootloader
             Exit Sub
         End If
 
-        picEraseSt.Image = image.FromFile(My.Application.Info.DirectoryPath & "\pictures\botones\gray.bmp")
+        picEraseSt.Image = image.FromFile(My.Application.Info.DirectoryPath & "/pictures/botones/gray.bmp")
         subDisabledButtons()
         subClearProgressErase()
         subAddStatus("Erasing ... ")
@@ -432,11 +432,11 @@ Public Class Bootloader
 
         If fnEraseMemory() Then
             subAddStatus(tab & "Done" & strenter)
-            picEraseSt.Image = image.FromFile(My.Application.Info.DirectoryPath & "\pictures\botones\ok.jpg")
+            picEraseSt.Image = image.FromFile(My.Application.Info.DirectoryPath & "/pictures/botones/ok.jpg")
 
         Else
             subAddStatus(tab & "Error while Erasing" & strenter)
-            picEraseSt.Image = image.FromFile(My.Application.Info.DirectoryPath & "\pictures\botones\error.jpg")
+            picEraseSt.Image = image.FromFile(My.Application.Info.DirectoryPath & "/pictures/botones/error.jpg")
 
         End If
         subEnabledButtons()
@@ -453,7 +453,7 @@ Public Class Bootloader
         ' flag is cleared at the end.
         bBlankCheck_Enabled1 = True
         subDisabledButtons()
-        picBlankSt.Image = image.FromFile(My.Application.Info.DirectoryPath & "\pictures\botones\gray.bmp")
+        picBlankSt.Image = image.FromFile(My.Application.Info.DirectoryPath & "/pictures/botones/gray.bmp")
         subClearProgressBlank()
         subAddStatus("Blank checking ... ")
 
@@ -462,12 +462,12 @@ Public Class Bootloader
         End If
 
         If fnVerifyBlankCheck() Then
-            picBlankSt.Image = image.FromFile(My.Application.Info.DirectoryPath & "\pictures\botones\ok.jpg")
+            picBlankSt.Image = image.FromFile(My.Application.Info.DirectoryPath & "/pictures/botones/ok.jpg")
             subAddStatus(tab & "Done" & strenter)
 
         Else
             Timer_blinkProgressBar.Enabled = False
-            picBlankSt.Image = image.FromFile(My.Application.Info.DirectoryPath & "\pictures\botones\error.jpg")
+            picBlankSt.Image = image.FromFile(My.Application.Info.DirectoryPath & "/pictures/botones/error.jpg")
             subAddStatus(tab & "Error" & strenter)
 
         End If
@@ -487,7 +487,7 @@ Public Class Bootloader
         End If
 
         bProgram_Enabled1 = True '****
-        picProgramSt.Image = image.FromFile(My.Application.Info.DirectoryPath & "\pictures\botones\gray.bmp")
+        picProgramSt.Image = image.FromFile(My.Application.Info.DirectoryPath & "/pictures/botones/gray.bmp")
         subDisabledButtons()
 
         If boolFileGood Then
@@ -519,7 +519,7 @@ Public Class Bootloader
         End If
 
         bVerify_Enabled1 = True
-        picVerifySt.Image = image.FromFile(My.Application.Info.DirectoryPath & "\pictures\botones\gray.bmp")
+        picVerifySt.Image = image.FromFile(My.Application.Info.DirectoryPath & "/pictures/botones/gray.bmp")
         subDisabledButtons()
         If boolFileGood Then
 
@@ -548,11 +548,11 @@ Public Class Bootloader
         subProcesaArchivo()
 
         If fnProgramar(135) Then
-            picVerifySt.Image = image.FromFile(My.Application.Info.DirectoryPath & "\pictures\botones\ok.jpg")
+            picVerifySt.Image = image.FromFile(My.Application.Info.DirectoryPath & "/pictures/botones/ok.jpg")
             subAddStatus(tab & "Done" & strenter)
         Else
             Timer_blinkProgressBar.Enabled = False
-            picVerifySt.Image = image.FromFile(My.Application.Info.DirectoryPath & "\pictures\botones\error.jpg")
+            picVerifySt.Image = image.FromFile(My.Application.Info.DirectoryPath & "/pictures/botones/error.jpg")
             subAddStatus(tab & "Error" & strenter)
 
         End If
@@ -589,40 +589,40 @@ Public Class Bootloader
     End Sub
     Private Sub chkBtnErase_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkBtnErase.Click
         If bErase_Enabled = False Then
-            chkBtnErase.Image = image.FromFile(My.Application.Info.DirectoryPath & "\pictures\botones\arrow_Selected.bmp")
+            chkBtnErase.Image = image.FromFile(My.Application.Info.DirectoryPath & "/pictures/botones/arrow_Selected.bmp")
             bErase_Enabled = True
         Else
-            chkBtnErase.Image = image.FromFile(My.Application.Info.DirectoryPath & "\pictures\botones\arrow_Select.bmp")
+            chkBtnErase.Image = image.FromFile(My.Application.Info.DirectoryPath & "/pictures/botones/arrow_Select.bmp")
             bErase_Enabled = False
         End If
     End Sub
 
     Private Sub chkBtnBlank_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkBtnBlank.Click
         If bBlankCheck_Enabled = False Then
-            chkBtnBlank.Image = image.FromFile(My.Application.Info.DirectoryPath & "\pictures\botones\arrow_Selected.bmp")
+            chkBtnBlank.Image = image.FromFile(My.Application.Info.DirectoryPath & "/pictures/botones/arrow_Selected.bmp")
             bBlankCheck_Enabled = True
         Else
-            chkBtnBlank.Image = image.FromFile(My.Application.Info.DirectoryPath & "\pictures\botones\arrow_Select.bmp")
+            chkBtnBlank.Image = image.FromFile(My.Application.Info.DirectoryPath & "/pictures/botones/arrow_Select.bmp")
             bBlankCheck_Enabled = False
         End If
     End Sub
 
     Private Sub chkBtnProgram_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkBtnProgram.Click
         If bProgram_Enabled = False Then
-            chkBtnProgram.Image = image.FromFile(My.Application.Info.DirectoryPath & "\pictures\botones\arrow_Selected.bmp")
+            chkBtnProgram.Image = image.FromFile(My.Application.Info.DirectoryPath & "/pictures/botones/arrow_Selected.bmp")
             bProgram_Enabled = True
         Else
-            chkBtnProgram.Image = image.FromFile(My.Application.Info.DirectoryPath & "\pictures\botones\arrow_Select.bmp")
+            chkBtnProgram.Image = image.FromFile(My.Application.Info.DirectoryPath & "/pictures/botones/arrow_Select.bmp")
             bProgram_Enabled = False
         End If
     End Sub
 
     Private Sub chkBtnVerify_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkBtnVerify.Click
         If bVerify_Enabled = False Then
-            chkBtnVerify.Image = image.FromFile(My.Application.Info.DirectoryPath & "\pictures\botones\arrow_Selected.bmp")
+            chkBtnVerify.Image = image.FromFile(My.Application.Info.DirectoryPath & "/pictures/botones/arrow_Selected.bmp")
             bVerify_Enabled = True
         Else
-            chkBtnVerify.Image = image.FromFile(My.Application.Info.DirectoryPath & "\pictures\botones\arrow_Select.bmp")
+            chkBtnVerify.Image = image.FromFile(My.Application.Info.DirectoryPath & "/pictures/botones/arrow_Select.bmp")
             bVerify_Enabled = False
         End If
     End Sub
@@ -770,7 +770,7 @@ Public Class Bootloader
 
         Dim errors As Boolean
 
-        Dim filepath As String = My.Application.Info.DirectoryPath & "\Lof10.txt"
+        Dim filepath As String = My.Application.Info.DirectoryPath & "/Lof10.txt"
         Dim compacttables As String
         Dim objReader As New StreamReader(filepath, System.Text.Encoding.Default, True)
         Dim row As Integer = 0
@@ -1443,10 +1443,10 @@ Public Class Bootloader
     Private Sub Button13_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button13.Click
 
         If bHelp Then
-            Button13.Image = image.FromFile(My.Application.Info.DirectoryPath & "\pictures\botones\helpf.bmp")
+            Button13.Image = image.FromFile(My.Application.Info.DirectoryPath & "/pictures/botones/helpf.bmp")
             bHelp = False
         Else
-            Button13.Image = image.FromFile(My.Application.Info.DirectoryPath & "\pictures\botones\helpt1.bmp")
+            Button13.Image = image.FromFile(My.Application.Info.DirectoryPath & "/pictures/botones/helpt1.bmp")
             bHelp = True
         End If
     End Sub

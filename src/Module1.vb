@@ -44,6 +44,38 @@ Structure WINUSB_PIPE_INFORMATION
     Dim MaximumPacketSize As Integer
     Dim Interval As Byte
 End Structure
+''' <summary>
+''' The device interface GUID passed ByRef to usb_open_device: the 16-byte GUID layout of a 32-bit,
+''' two 16-bit and eight 8-bit fields.
+''' </summary>
+Structure GUID_APP
+    Dim DataA As Integer
+    Dim DataB As UInt16
+    Dim DataC As UInt16
+    Dim Data0 As Byte
+    Dim Data1 As Byte
+    Dim Data2 As Byte
+    Dim Data3 As Byte
+    Dim Data4 As Byte
+    Dim Data5 As Byte
+    Dim Data6 As Byte
+    Dim Data7 As Byte
+End Structure
+
+''' <summary>
+''' The standard 9-byte USB interface descriptor, filled in by usb_QueryInterfaceSettings.
+''' </summary>
+Structure USB_INTERFACE_DESCRIPTOR
+    Dim bLength As Byte
+    Dim bDescriptorType As Byte
+    Dim bInterfaceNumber As Byte
+    Dim bAlternateSetting As Byte
+    Dim bNumEndpoints As Byte
+    Dim bInterfaceClass As Byte
+    Dim bInterfaceSubClass As Byte
+    Dim bInterfaceProtocol As Byte
+    Dim iInterface As Byte
+End Structure
 Module Module1
 
     Public Const PIPE_TRANSFER_TIMEOUT As Integer = 3
