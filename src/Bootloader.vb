@@ -1517,13 +1517,14 @@ Public Class Bootloader
         i = 0 'update Checksum a demas preguntar por archivos
 
         Dim sdatostemp As String = rtextboxStatus.Text
-        For m As Integer = 0 To 63
-            datos(m) = &HFF
-        Next
         Dim ik As Integer = 0
         Dim bcont As Byte = 0
         Dim iVal As UShort
         While ik <= 1983 'Range 4096 to 128k ( only )
+            ' Refilled for each block, since the status poll below reads into datos(0).
+            For m As Integer = 0 To 63
+                datos(m) = &HFF
+            Next
             iVal = 64
             idir = &H1000 + (ik * 64)
             ' htempaddr becomes 256 at block 960 (address 0x10000) and stays set, since addresses
@@ -1539,6 +1540,7 @@ Public Class Bootloader
 
             bres = False     'se va aplicar segun si en el feedback manda un 00 0 un 80
             bcont = 0
+            ic = 0
 
             ' One send and one status poll per block, with no retry.
             While Not bres And bcont < 1

@@ -46,7 +46,8 @@ Public Class FlashTests
 
     <Fact>
     Public Sub BlankCheckIsDoneOnErasedFlashAndErrorWhereDataWasProgrammed()
-        Dim form As Bootloader = OpenForm(WriteS19(S3(&H1000, Data)))
+        ' Far past the first block, so the status of every block must be read.
+        Dim form As Bootloader = OpenForm(WriteS19(S3(&H1F000, Data)))
         form.comboLastfile.SelectedIndex = 0
         form.btnErase.PerformClick()
 
