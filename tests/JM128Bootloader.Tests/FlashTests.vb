@@ -14,6 +14,13 @@ Public Class FlashTests
         Return "File Selected: [" & form.comboLastfile.Text & "]" & vbNewLine
     End Function
 
+    ''' <summary>Opens the window with an S19 file of the given records chosen from the recent list.</summary>
+    Private Shared Function OpenWithFile(ByVal ParamArray records() As String) As Bootloader
+        Dim form As Bootloader = OpenForm(WriteS19(records))
+        form.comboLastfile.SelectedIndex = 0
+        Return form
+    End Function
+
     Private Shared Function Status(ByVal form As Bootloader) As String
         Return form.rtextboxStatus.Text
     End Function
@@ -47,8 +54,7 @@ Public Class FlashTests
     <Fact>
     Public Sub BlankCheckIsDoneOnErasedFlashAndErrorWhereDataWasProgrammed()
         ' Far past the first block, so the status of every block must be read.
-        Dim form As Bootloader = OpenForm(WriteS19(S3(&H1F000, Data)))
-        form.comboLastfile.SelectedIndex = 0
+        Dim form As Bootloader = OpenWithFile(S3(&H1F000, Data))
         form.btnErase.PerformClick()
 
         form.btnBlank.PerformClick()
@@ -100,8 +106,7 @@ Public Class FlashTests
 
     <Fact>
     Public Sub AutoErasesChecksProgramsAndVerifies()
-        Dim form As Bootloader = OpenForm(WriteS19(S3(&H1000, Data)))
-        form.comboLastfile.SelectedIndex = 0
+        Dim form As Bootloader = OpenWithFile(S3(&H1000, Data))
 
         form.btnAuto.PerformClick()
 
@@ -111,8 +116,7 @@ Public Class FlashTests
 
     <Fact>
     Public Sub ExecuteRunsTheSelectedSteps()
-        Dim form As Bootloader = OpenForm(WriteS19(S3(&H1000, Data)))
-        form.comboLastfile.SelectedIndex = 0
+        Dim form As Bootloader = OpenWithFile(S3(&H1000, Data))
 
         form.btnExecute.PerformClick()
         Assert.Equal(Selected(form) & Erased & ProgrammedAndVerified, Status(form))
@@ -131,9 +135,7 @@ Public Class FlashTests
     Public Sub OnlyS3RecordsInsideTheFlashAreSent()
         ' Sent, these would land at 0x10100 (bit 16 of 0x30100), at 0x1000 (the tail of 0x0FF8)
         ' and at 0x1F000 (an S2 record read as S3).
-        Dim outside As String = WriteS19(S3(&H30100, Data), S3(&HFF8, Data), "S2140001F000" & String.Concat(Enumerable.Repeat("11", 16)) & "00")
-        Dim form As Bootloader = OpenForm(outside)
-        form.comboLastfile.SelectedIndex = 0
+        Dim form As Bootloader = OpenWithFile(S3(&H30100, Data), S3(&HFF8, Data), "S2140001F000" & String.Concat(Enumerable.Repeat("11", 16)) & "00")
         form.btnErase.PerformClick()
 
         form.btnProgram.PerformClick()
