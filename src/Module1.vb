@@ -41,7 +41,7 @@ End Enum
 Structure WINUSB_PIPE_INFORMATION
     Dim PipeType As USBD_PIPE_TYPE
     Dim PipeId As Byte
-    Dim MaximumPacketSize As Integer
+    Dim MaximumPacketSize As UShort
     Dim Interval As Byte
 End Structure
 ''' <summary>

@@ -21,7 +21,7 @@ typedef struct {
 typedef struct {
     int32_t PipeType;
     uint8_t PipeId;
-    int32_t MaximumPacketSize;
+    uint16_t MaximumPacketSize;
     uint8_t Interval;
 } WINUSB_PIPE_INFORMATION;
 

@@ -33,6 +33,7 @@ Public Class FlashTests
 
         Assert.True(IsGreen(form.picUSB.Image))
         Assert.False(form.Timer_openUSB.Enabled)
+        Assert.Equal(64, sWinusb_ep1.MaximumPacketSize)
         Pump(1200)
         Assert.True(form.Timer_chkJM128.Enabled)
         Assert.True(IsGreen(form.picUSB.Image))
