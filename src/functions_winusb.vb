@@ -116,7 +116,7 @@ usbnoabre:
         Dim resul As Boolean
         Dim bytes_escritos_length As Integer
         bWrite_Good = False
-        resul = usb_WritePipe(sWinusb_ep2.PipeId, Buffer, BufferLength, bytes_escritos_length)
+        resul = usb_WritePipe(sWinusb_ep1.PipeId, Buffer, BufferLength, bytes_escritos_length)
         If bytes_escritos_length = BufferLength Then
             fnWinusb_Write_Pipe1 = True
         Else
@@ -147,7 +147,7 @@ usbnoabre:
         Dim resul As Boolean
         Dim bytes_escritos_length As Integer
         bWrite_Good = False
-        resul = usb_WritePipe(sWinusb_ep2.PipeId, Buffer, BufferLength, bytes_escritos_length)
+        resul = usb_WritePipe(sWinusb_ep3.PipeId, Buffer, BufferLength, bytes_escritos_length)
         If bytes_escritos_length = BufferLength Then
             fnWinusb_Write_Pipe3 = True
         Else
