@@ -888,16 +888,20 @@ Public Class Bootloader
             Dim bufferOFF As Byte = &H8F '10001111
 
             Dim iPagehighbit As UShort
+            Dim datosRecord() As Byte = datos.Clone()
 
             bres = False
             bcont = 0
             ' Up to three sends per record. After each send the status request 0x8F is polled, and
-            ' a reply byte of 1 counts as done.
+            ' a reply byte of 1 counts as done. The poll reads its reply into datos(0), so each
+            ' send starts again from the record's address and bytes.
             While Not bres And bcont < 3
                 System.Windows.Forms.Application.DoEvents()
                 If iBytesXpag < 8 Then
                     bflag = True
                 End If
+                idir = itemp
+                datos = datosRecord.Clone()
                 rtextboxStatus.Text = sdatostemp & "0x" & Hex(idir)
 
                 iPagehighbit = 0
@@ -921,6 +925,7 @@ Public Class Bootloader
                 ' matches the number of bytes copied into datos above.
                 iLength = iBytesXpag - 5
                 If fnWinusb_ControlOut(iComando, iPagehighbit, idir, iLength, datos) Then
+                    ikk = 0
 
                     Do While ikk < 3 And Not bres
                         System.Windows.Forms.Application.DoEvents()
@@ -943,7 +948,7 @@ Public Class Bootloader
 
                         ikk = ikk + 1
                     Loop
-                    If ikk >= 20 Then
+                    If ikk >= 3 Then
                         subAddStatus("Timeout.")
 
                     End If
@@ -1075,6 +1080,7 @@ Public Class Bootloader
             Do While Not bres And icont < 3
                 Dim paso As Boolean
                 System.Windows.Forms.Application.DoEvents()
+                ierase8 = ierase
                 serasestate = "S:" & Str(itemp) & "  Dir ini: " & Hex(ierase8) & "  Dir Fin: " & Hex(iaddress_lsb)
                 rtextboxStatus.Text = strtowrite & "0x" & Hex(ierase8) & " to 0x" & Hex(ierase8 + &H3FF)
 
@@ -1090,6 +1096,7 @@ Public Class Bootloader
                 ' Command 0x82 carries no data (length 0). The status is then read with 0x8F, and
                 ' a byte of 1 means the block is done.
                 If fnWinusb_ControlOut(bufferProgram, idireccion, ierase8, 0, datos) Then
+                    ikk = 0
                     Do While ikk < 3 And Not bres
                         System.Windows.Forms.Application.DoEvents()
 

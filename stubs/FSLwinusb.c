@@ -27,10 +27,17 @@ typedef struct {
 
 static uint8_t flash[FLASH_SIZE];
 static uint8_t status;
+static int busy_polls;
 
 __attribute__((constructor)) static void plug_in(void)
 {
     memset(flash, 0xFF, sizeof flash);
+}
+
+/* Test switch, not in the real library: the next `polls` status polls answer busy (0). */
+void stand_in_answer_busy(int polls)
+{
+    busy_polls = polls;
 }
 
 /* wValue and wIndex are read big-endian. */
@@ -71,7 +78,9 @@ int usb_ControlTransfer(WINUSB_SETUP_PACKET *setup, uint8_t *buffer, int length,
     uint32_t address = (uint32_t)swapped(setup->Value) * 0x10000 + swapped(setup->Index);
     *transferred = 0;
     if (setup->RequestType == 0xC0 && setup->Request == 0x8F) {
-        buffer[0] = status;
+        buffer[0] = busy_polls > 0 ? 0 : status;
+        if (busy_polls > 0)
+            busy_polls--;
     } else if (setup->RequestType == 0x40 && setup->Request == 0x82) {
         if (address >= FLASH_SIZE)
             status = 255;

@@ -6,6 +6,9 @@ Module Board
 
     Public ReadOnly Folder As String = Path.GetDirectoryName(GetType(Bootloader).Assembly.Location)
 
+    ''' <summary>The stand-in's test switch: its next status polls answer busy.</summary>
+    Declare Sub stand_in_answer_busy Lib "FSLwinusb.dll" (ByVal polls As Integer)
+
     ''' <summary>Runs the form's timers and events for the given time, or until done is true.</summary>
     Public Sub Pump(ByVal milliseconds As Integer, Optional ByVal done As Func(Of Boolean) = Nothing)
         Dim until As Date = Date.Now.AddMilliseconds(milliseconds)

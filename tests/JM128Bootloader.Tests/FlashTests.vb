@@ -49,6 +49,14 @@ Public Class FlashTests
         Assert.Equal(Erased, Status(form))
         Assert.True(IsGreen(form.picEraseSt.Image))
         Assert.All({form.picErase_1, form.picErase_2, form.picErase_3, form.picErase_4, form.picErase_5, form.picErase_6, form.picErase_7}, Sub(light) Assert.True(light.Visible))
+
+        ' A block whose status polls answer busy three times is sent again, to the same block.
+        Dim shown As New List(Of String)
+        AddHandler form.rtextboxStatus.TextChanged, Sub() shown.Add(Status(form))
+        stand_in_answer_busy(3)
+        form.btnErase.PerformClick()
+        Assert.EndsWith(Erased, Status(form))
+        Assert.Equal(2, shown.Where(Function(text) text.EndsWith("Erasing ... 0x1000 to 0x13FF")).Count())
         form.Close()
     End Sub
 
@@ -81,6 +89,17 @@ Public Class FlashTests
         Assert.EndsWith("Verifying ... 0x1FFF0" & vbTab & "Done" & vbNewLine, Status(form))
 
         form.comboLastfile.SelectedIndex = 1
+        form.btnVerify.PerformClick()
+        Assert.EndsWith(vbTab & "Error" & vbNewLine, Status(form))
+
+        ' A record whose status polls answer busy three times is sent again to its own address,
+        ' and the records after it are still checked.
+        form.comboLastfile.SelectedIndex = 0
+        stand_in_answer_busy(3)
+        form.btnVerify.PerformClick()
+        Assert.EndsWith("Verifying ... 0x1FFF0" & vbTab & "Done" & vbNewLine, Status(form))
+        form.comboLastfile.SelectedIndex = 1
+        stand_in_answer_busy(3)
         form.btnVerify.PerformClick()
         Assert.EndsWith(vbTab & "Error" & vbNewLine, Status(form))
         form.Close()
