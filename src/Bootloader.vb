@@ -116,11 +116,13 @@ Public Class Bootloader
 
     End Sub
     Private Sub subJM128Connected()
+        If Not picUSB.Image Is Nothing Then picUSB.Image.Dispose()
         picUSB.Image = image.FromFile(My.Application.Info.DirectoryPath & "/pictures/botones/greenicon.jpg")
 
     End Sub
 
     Private Sub subJM128Disconnected()
+        If Not picUSB.Image Is Nothing Then picUSB.Image.Dispose()
         picUSB.Image = image.FromFile(My.Application.Info.DirectoryPath & "/pictures/botones/redicon.jpg")
 
 
@@ -792,6 +794,7 @@ Public Class Bootloader
 
                     compacttables = saLastOpenFiles(row)
                     Dim objReader2 As New StreamReader(compacttables, System.Text.Encoding.Default, True)
+                    objReader2.Close()
 
                 Catch ex As Exception
                     errors = True
