@@ -1365,7 +1365,8 @@ Public Class Bootloader
             Exit Sub
         End If
         MyFileOpen.FileName = comboLastfile.Items(comboLastfile.SelectedIndex)
-        If MyFileOpen.CheckFileExists And MyFileOpen.CheckPathExists Then
+        boolFileGood = False
+        If File.Exists(MyFileOpen.FileName) Then
             rtextboxStatus.Text = "File Selected: [" & MyFileOpen.FileName & "]" & strenter
             comboLastfile.Text = MyFileOpen.FileName
 

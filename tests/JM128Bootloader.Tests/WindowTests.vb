@@ -7,12 +7,19 @@ Public Class WindowTests
     Public Sub RecentFilesListThoseThatStillExistAndChoosingOneSelectsIt()
         Dim kept As String = WriteS19(S3(&H1000, 1))
         Dim gone As String = WriteS19(S3(&H1000, 2))
+        Dim goneLater As String = WriteS19(S3(&H1000, 3))
         File.Delete(gone)
-        Dim form As Bootloader = OpenForm(gone, kept)
+        Dim form As Bootloader = OpenForm(gone, kept, goneLater)
 
-        Assert.Equal(New Object() {kept}, form.comboLastfile.Items.Cast(Of Object)().ToArray())
+        Assert.Equal(New Object() {kept, goneLater}, form.comboLastfile.Items.Cast(Of Object)().ToArray())
         form.comboLastfile.SelectedIndex = 0
         Assert.Equal("File Selected: [" & kept & "]" & vbNewLine, form.rtextboxStatus.Text)
+
+        ' A listed file deleted since the start is not taken, so Program asks for a file.
+        File.Delete(goneLater)
+        form.comboLastfile.SelectedIndex = 1
+        Assert.Single(Answering(AddressOf form.btnProgram.PerformClick))
+        Assert.EndsWith("No .S19 file selected", form.rtextboxStatus.Text)
         form.Close()
     End Sub
 
