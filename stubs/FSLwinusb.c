@@ -78,9 +78,11 @@ int usb_ControlTransfer(WINUSB_SETUP_PACKET *setup, uint8_t *buffer, int length,
     uint32_t address = (uint32_t)swapped(setup->Value) * 0x10000 + swapped(setup->Index);
     *transferred = 0;
     if (setup->RequestType == 0xC0 && setup->Request == 0x8F) {
-        buffer[0] = busy_polls > 0 ? 0 : status;
-        if (busy_polls > 0)
+        if (busy_polls > 0) {
             busy_polls--;
+            buffer[0] = 0;
+        } else
+            buffer[0] = status;
     } else if (setup->RequestType == 0x40 && setup->Request == 0x82) {
         if (address >= FLASH_SIZE)
             status = 255;
