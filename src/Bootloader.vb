@@ -328,7 +328,7 @@ Public Class Bootloader
         Finally
 
             If Not oExcelFile Is Nothing Then
-                CType(oExcelFile, IDisposable).Dispose()
+                oExcelFile.Dispose()
             End If
 
         End Try
@@ -773,7 +773,6 @@ Public Class Bootloader
         Dim errors As Boolean
 
         Dim filepath As String = My.Application.Info.DirectoryPath & "/Lof10.txt"
-        Dim compacttables As String
         Dim objReader As New StreamReader(filepath, System.Text.Encoding.Default, True)
         Dim row As Integer = 0
         Do
@@ -792,8 +791,7 @@ Public Class Bootloader
 
                 Try
 
-                    compacttables = saLastOpenFiles(row)
-                    Dim objReader2 As New StreamReader(compacttables, System.Text.Encoding.Default, True)
+                    Dim objReader2 As New StreamReader(saLastOpenFiles(row), System.Text.Encoding.Default, True)
                     objReader2.Close()
 
                 Catch ex As Exception
@@ -826,7 +824,7 @@ Public Class Bootloader
         Dim i As Integer = 0
         Dim ikk As Integer = 0
         Dim k As Integer
-        Dim sdato, sdatostemp, sdato1 As String
+        Dim sdato, sdatostemp As String
         Dim paso As Integer = 0
         Dim iBytesXpag As UShort = 0
         Dim bcont As Byte = 0
@@ -873,18 +871,15 @@ Public Class Bootloader
                 datos(k) = &HFF
             Next
 
-            sdato1 = ""
             Dim m, itemp1 As Integer
             itemp1 = 0
-            Dim s7, stemp0, stemp1, sdato2 As String
+            Dim stemp0, stemp1, sdato2 As String
             If Not bBlankCheck_Enabled1 Then
                 ' Bytes 0 to 4 of a record are the count and the four address bytes, so data
                 ' starts at byte 5 (text position 11). The loop stops at count - 1 and leaves out
                 ' the trailing checksum byte. For example, a count of 0x15 yields 16 data bytes.
                 For m = 5 To iBytesXpag - 1
-                    s7 = Mid(sdato, (m * 2 + 1), 2)
                     datos(m - 5) = Val("&h" & Mid(sdato, ((m * 2) + 1), 2))
-                    sdato1 = sdato1 & Microsoft.VisualBasic.Right("00" & Hex(datos(m - 5)), 2) & " "
                 Next
             End If
 
@@ -1049,12 +1044,10 @@ Public Class Bootloader
 
     Private Function fnEraseMemory() As Boolean
         Dim bok, bres As Boolean
-        Dim iaddress_lsb As Integer  'direccion a quemar
         Dim bceros As Boolean
         Dim ierase8 As Long
         Dim idireccion As UShort  'direccion a quemar
         Dim strtowrite As String = rtextboxStatus.Text
-        Dim itemp As Integer
         Dim ikk As Integer
 
         ' Erases in 1 KB steps. k = 0..123 gives start addresses 0x1000 to 0x1FC00, and the last
@@ -1073,10 +1066,8 @@ Public Class Bootloader
 
             Dim datos(7) As Byte
             bres = False
-            itemp = 0
 
             Dim icont As Integer = 0
-            Dim serasestate As String
 
             Dim sBye_low, stemp1, stemp0 As String
 
@@ -1084,7 +1075,6 @@ Public Class Bootloader
                 Dim paso As Boolean
                 System.Windows.Forms.Application.DoEvents()
                 ierase8 = ierase
-                serasestate = "S:" & Str(itemp) & "  Dir ini: " & Hex(ierase8) & "  Dir Fin: " & Hex(iaddress_lsb)
                 rtextboxStatus.Text = strtowrite & "0x" & Hex(ierase8) & " to 0x" & Hex(ierase8 + &H3FF)
 
                 stemp0 = Microsoft.VisualBasic.Right("0000" & Hex(ierase8 And &HFFFF), 4)
@@ -1111,7 +1101,6 @@ Public Class Bootloader
                         If bok And datos(0) = 1 Then  'equivale a completado o no 0 =>busy..so its done in this situation  10000001
                             bres = True
                             ikk = 0
-                            itemp = itemp + 1
                         Else
 
                             paso = True

@@ -90,8 +90,7 @@ usbnoabre:
 
     Public Function fnWinusb_QueryPipe(ByVal AlternateInterfaceNumber As Byte, ByVal PipeIndex As Byte, ByRef PipeInformation As WINUSB_PIPE_INFORMATION) As Boolean
         If bDebugMode Then Return True
-        Dim Resultado = usb_QueryPipe(AlternateInterfaceNumber, PipeIndex, PipeInformation)
-        Return Resultado
+        Return usb_QueryPipe(AlternateInterfaceNumber, PipeIndex, PipeInformation)
     End Function
     Public Function fnWinusb_Write_Pipe0(ByVal Buffer() As Byte, ByVal BufferLength As Integer) As Boolean
 
