@@ -305,10 +305,10 @@ Public Class Bootloader
         comboLastfile.Items.Clear()
 
         ' The writer replaces Lof10.txt in the application folder rather than appending.
-        Dim oExcelFile As IO.StreamWriter
+        Dim objWriter As IO.StreamWriter
 
         'Open the file for writting
-        oExcelFile = New IO.StreamWriter(My.Application.Info.DirectoryPath & "/Lof10.txt")
+        objWriter = New IO.StreamWriter(My.Application.Info.DirectoryPath & "/Lof10.txt")
 
         Try
 
@@ -317,18 +317,18 @@ Public Class Bootloader
             Do
                 If saArchivo(ipasos) <> "" Then
                     comboLastfile.Items.Add(saArchivo(ipasos))
-                    oExcelFile.WriteLine(saArchivo(ipasos))
+                    objWriter.WriteLine(saArchivo(ipasos))
                 End If
 
                 ipasos = ipasos + 1
 
             Loop Until ipasos > 9
 
-            oExcelFile.Close()
+            objWriter.Close()
         Finally
 
-            If Not oExcelFile Is Nothing Then
-                oExcelFile.Dispose()
+            If Not objWriter Is Nothing Then
+                objWriter.Dispose()
             End If
 
         End Try
@@ -883,7 +883,7 @@ Public Class Bootloader
                 Next
             End If
 
-            Dim bufferOFF As Byte = &H8F '10001111
+            Dim iStatusCommand As Byte = &H8F '10001111
 
             Dim iPagehighbit As UShort
             Dim datosRecord() As Byte = datos.Clone()
@@ -927,7 +927,7 @@ Public Class Bootloader
 
                     Do While ikk < 3 And Not bres
                         System.Windows.Forms.Application.DoEvents()
-                        bflag = fnWinusb_ControlIn(bufferOFF, 0, 0, 1, datos)
+                        bflag = fnWinusb_ControlIn(iStatusCommand, 0, 0, 1, datos)
                         If bDebugMode Then
                             datos(0) = 1
                         End If
@@ -1060,9 +1060,9 @@ Public Class Bootloader
 
             End If
 
-            Dim buffer As Byte = &H8F '10001111
+            Dim iStatusCommand As Byte = &H8F '10001111
 
-            Dim bufferProgram As Byte = &H82 ' pagina buffer
+            Dim iEraseCommand As Byte = &H82 ' pagina buffer
 
             Dim datos(7) As Byte
             bres = False
@@ -1088,12 +1088,12 @@ Public Class Bootloader
 
                 ' Command 0x82 carries no data (length 0). The status is then read with 0x8F, and
                 ' a byte of 1 means the block is done.
-                If fnWinusb_ControlOut(bufferProgram, idireccion, ierase8, 0, datos) Then
+                If fnWinusb_ControlOut(iEraseCommand, idireccion, ierase8, 0, datos) Then
                     ikk = 0
                     Do While ikk < 3 And Not bres
                         System.Windows.Forms.Application.DoEvents()
 
-                        bok = fnWinusb_ControlIn(buffer, 0, 0, 1, datos)
+                        bok = fnWinusb_ControlIn(iStatusCommand, 0, 0, 1, datos)
                         If bDebugMode Then
                             datos(0) = 1
 
@@ -1534,9 +1534,9 @@ Public Class Bootloader
             End If
             idir = idir And &HFFFF
 
-            Dim bufferOFF As Byte = &H8F '10001111
+            Dim iStatusCommand As Byte = &H8F '10001111
 
-            Dim bufferOFF2 As Integer = &H87 ' pagina buffer
+            Dim iVerifyCommand As Integer = &H87 ' pagina buffer
 
             bres = False     'se va aplicar segun si en el feedback manda un 00 0 un 80
             bcont = 0
@@ -1559,11 +1559,11 @@ Public Class Bootloader
 
                 iLength = 64
 
-                If fnWinusb_ControlOut(bufferOFF2, htempaddr, idir, iLength, datos) Then
+                If fnWinusb_ControlOut(iVerifyCommand, htempaddr, idir, iLength, datos) Then
                     Do While ic < 1 And Not bres
                         System.Windows.Forms.Application.DoEvents()
 
-                        bok = fnWinusb_ControlIn(bufferOFF, 0, 0, 1, datos)
+                        bok = fnWinusb_ControlIn(iStatusCommand, 0, 0, 1, datos)
                         If bDebugMode Then
                             datos(0) = 1
                         End If

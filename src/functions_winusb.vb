@@ -241,7 +241,7 @@ usbnoabre:
     Public Function fnWinusb_ControlOut(ByVal comando As Byte, ByVal valor As UShort, ByVal indice As UShort, ByVal longitud As UShort, ByVal datos() As Byte) As Boolean
 
         Dim Resultado_off As Boolean
-        Dim control_in As WINUSB_SETUP_PACKET
+        Dim control_out As WINUSB_SETUP_PACKET
         Dim bytesleidos_length As Integer
         ' This check comes before the debug check, so the call fails even in debug mode until
         ' bJM128_Working is True.
@@ -250,13 +250,13 @@ usbnoabre:
         End If
         If bDebugMode Then Return True
         ' bmRequestType 0x40 means host-to-device, vendor request, device recipient.
-        control_in.RequestType = &H40
-        control_in.Request = comando
-        control_in.Index = indice
-        control_in.Length = longitud
-        control_in.Value = valor
+        control_out.RequestType = &H40
+        control_out.Request = comando
+        control_out.Index = indice
+        control_out.Length = longitud
+        control_out.Value = valor
 
-        Resultado_off = usb_ControlTransfer(control_in, datos, longitud, bytesleidos_length)
+        Resultado_off = usb_ControlTransfer(control_out, datos, longitud, bytesleidos_length)
         fnWinusb_ControlOut = False
         ' Both the library result and an exact byte count are required. The datos array must hold
         ' at least longitud bytes.
