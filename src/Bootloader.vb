@@ -220,7 +220,7 @@ Public Class Bootloader
 
     End Sub
 #Region "Load File to Boot"
-    Private Sub Button7_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnOpenfile.Click
+    Private Sub btnOpenfile_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnOpenfile.Click
         ' DoEvents inside the device loops lets this handler run again during a long operation.
         ' The flag makes such a nested click do nothing.
         If Not bInProcess Then
@@ -335,7 +335,7 @@ Public Class Bootloader
 
     End Sub
 
-    Private Sub Button7_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles btnOpenfile.MouseMove
+    Private Sub btnOpenfile_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles btnOpenfile.MouseMove
 
         subPut_Help_control(btnOpenfile, "Select .S19 File", e.X, e.Y)
 
@@ -348,7 +348,7 @@ Public Class Bootloader
 #End Region
 
 #Region "Execute"
-    Private Sub Button5_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnExecute.Click
+    Private Sub btnExecute_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnExecute.Click
         Dim BlankcheckOk As Boolean = False
 
         ' Erase and blank check need no file. They may run without one only when no file-based
@@ -566,7 +566,7 @@ Public Class Bootloader
 
     End Sub
 
-    Private Sub Button5_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles btnExecute.MouseMove
+    Private Sub btnExecute_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles btnExecute.MouseMove
 
         subPut_Help_control(btnExecute, "Execute selected Commands (Erase, Blanck Check, Program, Verify, Checksum)", e.X, e.Y)
 
@@ -1236,7 +1236,7 @@ Public Class Bootloader
 
     End Sub
 
-    Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnErase.Click
+    Private Sub btnErase_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnErase.Click
         If Not bInProcess Then
             bInProcess = True
             subClearSt()
@@ -1247,12 +1247,12 @@ Public Class Bootloader
 
     End Sub
 
-    Private Sub Button2_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles btnErase.MouseMove
+    Private Sub btnErase_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles btnErase.MouseMove
         subPut_Help_control(btnErase, "Click to Erase Memory", e.X, e.Y)
 
     End Sub
 
-    Private Sub Button4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnBlank.Click
+    Private Sub btnBlank_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnBlank.Click
         If Not bInProcess Then
             bInProcess = True
             subClearSt()
@@ -1263,12 +1263,12 @@ Public Class Bootloader
 
     End Sub
 
-    Private Sub Button4_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles btnBlank.MouseMove
+    Private Sub btnBlank_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles btnBlank.MouseMove
         subPut_Help_control(btnBlank, "Click to Verify that Flash Memory is Blank", e.X, e.Y)
 
     End Sub
 
-    Private Sub Button8_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnProgram.Click
+    Private Sub btnProgram_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnProgram.Click
         If Not bInProcess Then
             bInProcess = True
             subClearProgress()
@@ -1279,12 +1279,12 @@ Public Class Bootloader
 
     End Sub
 
-    Private Sub Button8_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles btnProgram.MouseMove
+    Private Sub btnProgram_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles btnProgram.MouseMove
         subPut_Help_control(btnProgram, "Click to Download the .S19 data to the MCU", e.X, e.Y)
 
     End Sub
 
-    Private Sub Button9_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnVerify.Click
+    Private Sub btnVerify_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnVerify.Click
         If Not bInProcess Then
             bInProcess = True
             subClearProgress()
@@ -1295,12 +1295,12 @@ Public Class Bootloader
 
     End Sub
 
-    Private Sub Button9_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles btnVerify.MouseMove
+    Private Sub btnVerify_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles btnVerify.MouseMove
         subPut_Help_control(btnVerify, "Click to Verify that the .S19 data is the same that the MCU has", e.X, e.Y)
 
     End Sub
 
-    Private Sub Button11_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnAuto.Click
+    Private Sub btnAuto_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnAuto.Click
         If boolFileGood Then
             If Not bInProcess Then
                 bInProcess = True
@@ -1329,7 +1329,7 @@ Public Class Bootloader
 
     End Sub
 
-    Private Sub Button11_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles btnAuto.MouseMove
+    Private Sub btnAuto_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles btnAuto.MouseMove
 
         subPut_Help_control(btnAuto, "Click to Execute all Commands (Erase, Blank check, Program, Verify, Checksum)", e.X, e.Y)
 
