@@ -864,7 +864,6 @@ Public Class Bootloader
             itemp = itemp And &HFFFF   ' pasar a 16 bits
             itemp = itemp + (i * &H10000)
 
-            idir = itemp ' puntero a la de 16 megas
             ' Filling with 0xFF first leaves every byte past the record's data at the erased-flash
             ' value.
             For k = 0 To 63 ' definir si hay que limpiar o no
@@ -898,7 +897,7 @@ Public Class Bootloader
                 If iBytesXpag < 8 Then
                     bflag = True
                 End If
-                idir = itemp
+                idir = itemp ' puntero a la de 16 megas
                 datos = datosRecord.Clone()
                 rtextboxStatus.Text = sdatostemp & "0x" & Hex(idir)
 
@@ -1053,7 +1052,6 @@ Public Class Bootloader
         ' Erases in 1 KB steps. k = 0..123 gives start addresses 0x1000 to 0x1FC00, and the last
         ' block ends at 0x1FFFF.
         For ierase As Long = &H1000 To &H1FFFF Step 1024
-            ierase8 = ierase
             idireccion = 0
             If (ierase And &H10000) / 65536 = 1 Then
                 idireccion = 256
